@@ -47,6 +47,7 @@ namespace Folder_Locker
                 {
                     if (ofd.FileNames.Count() > 1)
                     {
+                        path.Text = "";
                         int c = 0;
                         foreach (string file in ofd.FileNames)
                         {

@@ -1,0 +1,59 @@
+using System.Reflection;
+using System.Windows.Forms;
+using Folder_Locker.Properties;
+using Xunit;
+
+namespace Folder_Locker.Tests
+{
+    public class LogInTests
+    {
+        private static void Type(Form form, string box, string text)
+        {
+            Ui.Find<TextBox>(form, box).Text = text;
+        }
+
+        [Fact]
+        public void TheProgramOpensLockerOnlyAfterTheRightLogIn()
+        {
+            Settings.Default.Username = "alice";
+            Settings.Default.Password = "secret";
+            Program.CorrectLogIn = false;
+            MethodInfo main = typeof(Program).GetMethod("Main", BindingFlags.Static | BindingFlags.NonPublic);
+
+            Assert.Equal(new[] { "Vérification" }, Ui.Run(() => main.Invoke(null, null), Ui.Close));
+            Assert.False(Program.CorrectLogIn);
+
+            bool stayedAfterWrongLogIn = false;
+            var said = Ui.Run(() => main.Invoke(null, null),
+                logIn =>
+                {
+                    Type(logIn, "username", "alice");
+                    Type(logIn, "password", "wrong");
+                    Ui.Click("Continuer")(logIn);
+                    stayedAfterWrongLogIn = logIn.Visible;
+                    Type(logIn, "password", "secret");
+                    Ui.Click("Continuer")(logIn);
+                },
+                Ui.Click("OK"),
+                Ui.Close);
+
+            Assert.Equal(new[] { "Vérification", "Nom d'utilisateur ou mot de passe incorrect!", "Verouilleur" }, said);
+            Assert.True(stayedAfterWrongLogIn);
+        }
+
+        [Fact]
+        public void ShowPasswordShowsAndHidesIt()
+        {
+            using (var logIn = new LogIn())
+            {
+                var show = Ui.Find<CheckBox>(logIn, "showPassword");
+                var password = Ui.Find<TextBox>(logIn, "password");
+
+                show.Checked = true;
+                Assert.False(password.UseSystemPasswordChar);
+                show.Checked = false;
+                Assert.True(password.UseSystemPasswordChar);
+            }
+        }
+    }
+}
