@@ -85,7 +85,7 @@ Public Class frmMain
 
     End Function
     Private Sub ChangeUsernameOrPasswordToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ChangeUsernameOrPasswordToolStripMenuItem.Click
-        frmChange.ShowDialog()
+        Call New ChangeLogs().ShowDialog()
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click

@@ -1,0 +1,4 @@
+Namespace Folder_Locker
+Public Class Form2
+End Class
+End Namespace
