@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
-using System.Text;
 using System.Windows.Forms;
 using Folder_Locker.Properties;
 using Xunit;
@@ -150,13 +149,13 @@ namespace Folder_Locker.Tests
             var said = Ui.Run(() => Choose("Changer de mot de passe ou de nom d'utilisateur"),
                 changeLogs =>
                 {
-                    Ui.Find<TextBox>(changeLogs, "oldPassword").Text = "wrong";
-                    Ui.Find<TextBox>(changeLogs, "newUsername").Text = "bob";
-                    Ui.Find<TextBox>(changeLogs, "newPassword").Text = "hunter2";
+                    Ui.Type(changeLogs, "oldPassword", "wrong");
+                    Ui.Type(changeLogs, "newUsername", "bob");
+                    Ui.Type(changeLogs, "newPassword", "hunter2");
                     Ui.Click("Confirmer")(changeLogs);
                     Settings.Default.Reload();
                     passwordAfterWrongTry = Settings.Default.Password;
-                    Ui.Find<TextBox>(changeLogs, "oldPassword").Text = "secret";
+                    Ui.Type(changeLogs, "oldPassword", "secret");
                     Ui.Click("Confirmer")(changeLogs);
                 },
                 Ui.Click("OK"),

@@ -7,11 +7,6 @@ namespace Folder_Locker.Tests
 {
     public class LogInTests
     {
-        private static void Type(Form form, string box, string text)
-        {
-            Ui.Find<TextBox>(form, box).Text = text;
-        }
-
         [Fact]
         public void TheProgramOpensLockerOnlyAfterTheRightLogIn()
         {
@@ -27,11 +22,11 @@ namespace Folder_Locker.Tests
             var said = Ui.Run(() => main.Invoke(null, null),
                 logIn =>
                 {
-                    Type(logIn, "username", "alice");
-                    Type(logIn, "password", "wrong");
+                    Ui.Type(logIn, "username", "alice");
+                    Ui.Type(logIn, "password", "wrong");
                     Ui.Click("Continuer")(logIn);
                     stayedAfterWrongLogIn = logIn.Visible;
-                    Type(logIn, "password", "secret");
+                    Ui.Type(logIn, "password", "secret");
                     Ui.Click("Continuer")(logIn);
                 },
                 Ui.Click("OK"),

@@ -85,6 +85,11 @@ namespace Folder_Locker.Tests
             typeof(Control).GetMethod("OnKeyDown", Hidden).Invoke(control, new object[] { new KeyEventArgs(key) });
         }
 
+        public static void Type(Form form, string box, string text)
+        {
+            Find<TextBox>(form, box).Text = text;
+        }
+
         public static T Find<T>(Control parent, string name) where T : Control
         {
             return (T)parent.Controls.Find(name, true).Single();
