@@ -23,9 +23,9 @@ namespace Folder_Locker
 
         private void confirm_Click(object sender, EventArgs e)
         {
-            if(oldPassword.Text == Properties.Settings.Default.Password)
+            if(Program.HashPassword(oldPassword.Text, Properties.Settings.Default.Password) == Properties.Settings.Default.Password)
             {
-                Properties.Settings.Default.Password = newPassword.Text;
+                Properties.Settings.Default.Password = Program.HashPassword(newPassword.Text, "");
                 Properties.Settings.Default.Username = newUsername.Text;
                 Properties.Settings.Default.Save();
 

@@ -22,7 +22,7 @@ namespace Folder_Locker
 
         private void loginbtn_Click(object sender, EventArgs e)
         {
-            if(username.Text == Properties.Settings.Default.Username && password.Text == Properties.Settings.Default.Password)
+            if(username.Text == Properties.Settings.Default.Username && Program.HashPassword(password.Text, Properties.Settings.Default.Password) == Properties.Settings.Default.Password)
             {
                 Program.CorrectLogIn = true;
                 Close();

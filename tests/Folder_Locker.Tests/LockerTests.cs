@@ -142,7 +142,7 @@ namespace Folder_Locker.Tests
         public void ChangeLogsSavesTheNewLogsOnlyWithTheRightOldPassword()
         {
             Settings.Default.Username = "alice";
-            Settings.Default.Password = "secret";
+            string saved = Settings.Default.Password = Program.HashPassword("secret", "");
             Settings.Default.Save();
             string passwordAfterWrongTry = null;
 
@@ -163,10 +163,10 @@ namespace Folder_Locker.Tests
 
             Assert.Equal(new[] { "Changer de logs", "L'ancien mot de passe ne correspond pas",
                 "Nouveau nom d'utilisateur : bob" + Environment.NewLine + "Nouveau mot de passe : [Password]" }, said);
-            Assert.Equal("secret", passwordAfterWrongTry);
+            Assert.Equal(saved, passwordAfterWrongTry);
             Settings.Default.Reload();
             Assert.Equal("bob", Settings.Default.Username);
-            Assert.Equal("hunter2", Settings.Default.Password);
+            Assert.Equal(Settings.Default.Password, Program.HashPassword("hunter2", Settings.Default.Password));
         }
 
         [Fact]

@@ -10,10 +10,12 @@ namespace Folder_Locker.Tests
         [Fact]
         public void TheProgramOpensLockerOnlyAfterTheRightLogIn()
         {
-            Settings.Default.Username = "alice";
-            Settings.Default.Password = "secret";
-            Program.CorrectLogIn = false;
             MethodInfo main = typeof(Program).GetMethod("Main", BindingFlags.Static | BindingFlags.NonPublic);
+            Settings.Default.Reset();
+            Assert.Equal(new[] { "Vérification", "Verouilleur" }, Ui.Run(() => main.Invoke(null, null), Ui.Click("Continuer"), Ui.Close));
+            Settings.Default.Username = "alice";
+            Settings.Default.Password = Program.HashPassword("secret", "");
+            Program.CorrectLogIn = false;
 
             Assert.Equal(new[] { "Vérification" }, Ui.Run(() => main.Invoke(null, null), Ui.Close));
             Assert.False(Program.CorrectLogIn);
