@@ -24,10 +24,10 @@ Public Class frmMain
             Dim objDirInfo As New DirectoryInfo(FolderBrowserDialog1.SelectedPath)
             Dim files As String = objDirInfo.Parent.FullName + objDirInfo.Name
             ProgressBar1.Value = 35
-            ' With no ".{" in the path the folder gets the suffix appended. Otherwise everything
-            ' from the last "." on is cut off, e.g. "C:\Data\Work.{...}" becomes "C:\Data\Work".
+            ' With no ".{" in the path the folder gets the suffix appended. Otherwise it is locked
+            ' already and stays as it is.
             If FolderBrowserDialog1.SelectedPath.LastIndexOf(".{") = -1 Then
-                If objDirInfo.Root.Equals(objDirInfo.Parent.FullName) Then
+                If objDirInfo.Root.FullName.Equals(objDirInfo.Parent.FullName) Then
                     objDirInfo.MoveTo(objDirInfo.Parent.FullName + objDirInfo.Name + status)
                 Else
                     ' A parent such as "C:\Data" has no trailing separator, so one is inserted
@@ -41,8 +41,9 @@ Public Class frmMain
                 MessageBox.Show("Folder is Locked")
             Else
                 status = getstatus(status)
-                objDirInfo.MoveTo(FolderBrowserDialog1.SelectedPath.Substring(0, FolderBrowserDialog1.SelectedPath.LastIndexOf(".")))
                 txtLock.Text = FolderBrowserDialog1.SelectedPath.Substring(0, FolderBrowserDialog1.SelectedPath.LastIndexOf("."))
+                ProgressBar1.Value = 100
+                MessageBox.Show("Folder is Locked")
             End If
         End If
     End Sub
@@ -52,14 +53,11 @@ Public Class frmMain
             Dim objDirInfo As New DirectoryInfo(FolderBrowserDialog1.SelectedPath)
             Dim files As String = objDirInfo.Parent.FullName + objDirInfo.Name
             ProgressBar1.Value = 35
+            ' With no ".{" in the path the folder is not locked and stays as it is.
             If FolderBrowserDialog1.SelectedPath.LastIndexOf(".{") = -1 Then
-                If objDirInfo.Root.Equals(objDirInfo.Parent.FullName) Then
-                    objDirInfo.MoveTo(objDirInfo.Parent.FullName + objDirInfo.Name + status)
-                Else
-                    objDirInfo.MoveTo(objDirInfo.Parent.FullName + "\" + objDirInfo.Name + status)
-                End If
-
                 txtLock.Text = FolderBrowserDialog1.SelectedPath
+                ProgressBar1.Value = 100
+                MessageBox.Show("Folder is Unlocked")
             Else
                 status = getstatus(status)
                 objDirInfo.MoveTo(FolderBrowserDialog1.SelectedPath.Substring(0, FolderBrowserDialog1.SelectedPath.LastIndexOf(".")))

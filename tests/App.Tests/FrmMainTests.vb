@@ -2,7 +2,6 @@ Public Class FrmMainTests
     Implements IDisposable
 
     Private Const Locked As String = ".{2559a1f2-21d7-11d4-bdaf-00c04f60b9f0}"
-    Private Const Unlocked As String = ".{21ec2020-3aea-1069-a2dd-08002b30309d}"
     Private ReadOnly dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "frmMain-" & Guid.NewGuid().ToString("N"))).FullName
     Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(dir, "Work")).FullName
     Private ReadOnly main As New frmMain()
@@ -23,23 +22,23 @@ Public Class FrmMainTests
     End Function
 
     <Fact>
-    Public Sub LockAddsTheSuffixToAPlainFolderAndTakesItOffASuffixedOne()
+    Public Sub LockAddsTheSuffixToAPlainFolderAndLeavesALockedOneLocked()
         Assert.Equal("Folder is Locked", Press("btnLock", folder, Ui.Click("OK")).Last())
         Assert.True(Directory.Exists(folder & Locked))
         Assert.Equal(folder, Ui.Find(Of TextBox)(main, "txtLock").Text)
 
-        Press("btnLock", folder & Locked)
-        Assert.True(Directory.Exists(folder))
+        Assert.Equal("Folder is Locked", Press("btnLock", folder & Locked, Ui.Click("OK")).Last())
+        Assert.True(Directory.Exists(folder & Locked))
     End Sub
 
     <Fact>
-    Public Sub UnlockTakesTheSuffixOffASuffixedFolderAndAddsItsOwnToAPlainOne()
+    Public Sub UnlockTakesTheSuffixOffALockedFolderAndLeavesAPlainOneAsItIs()
         Directory.Move(folder, folder & Locked)
         Assert.Equal("Folder is Unlocked", Press("btnUnlock", folder & Locked, Ui.Click("OK")).Last())
         Assert.True(Directory.Exists(folder))
 
-        Press("btnUnlock", folder)
-        Assert.True(Directory.Exists(folder & Unlocked))
+        Assert.Equal("Folder is Unlocked", Press("btnUnlock", folder, Ui.Click("OK")).Last())
+        Assert.True(Directory.Exists(folder))
     End Sub
 
     <Fact>
