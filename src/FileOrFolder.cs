@@ -19,8 +19,8 @@ namespace Folder_Locker
 
         public static string ShowOne()
         {
-            FileOrFolder fof = new FileOrFolder();
-            return fof.ShowDialog();
+            using (FileOrFolder fof = new FileOrFolder())
+                return fof.ShowDialog();
         }
 
         public new string ShowDialog()
