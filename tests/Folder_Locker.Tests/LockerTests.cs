@@ -166,6 +166,7 @@ namespace Folder_Locker.Tests
             Assert.Equal(saved, passwordAfterWrongTry);
             Settings.Default.Reload();
             Assert.Equal("bob", Settings.Default.Username);
+            Assert.Equal(Resources.DefaultCryptageKey, Settings.Default.CryptageKey);
             Assert.Equal(Settings.Default.Password, Program.HashPassword("hunter2", Settings.Default.Password));
         }
 
