@@ -141,8 +141,8 @@ namespace Folder_Locker
         {
             if(verouillageToolStripMenuItem.Checked)
             {
-                FileLocker b = FileLocker.Create();
-                b.Lock(filePath);
+                FileLocker fl = FileLocker.Create();
+                fl.Lock(filePath);
                 if (showSuccessMessage) MessageBox.Show("Fichier verrouillé", "Succès", MessageBoxButtons.OK, MessageBoxIcon.None);
             }
             else if(cryptageToolStripMenuItem.Checked)
@@ -161,8 +161,8 @@ namespace Folder_Locker
         {
             if(verouillageToolStripMenuItem.Checked)
             {
-                FileLocker b = FileLocker.Create();
-                b.Unlock(filePath);
+                FileLocker fl = FileLocker.Create();
+                fl.Unlock(filePath);
                 if (showSuccessMessage) MessageBox.Show("Fichier déverrouillé", "Succès", MessageBoxButtons.OK, MessageBoxIcon.None);
             }
             else if(cryptageToolStripMenuItem.Checked)
