@@ -22,7 +22,6 @@ Public Class frmMain
         status = arr(0)
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             Dim objDirInfo As New DirectoryInfo(FolderBrowserDialog1.SelectedPath)
-            Dim files As String = objDirInfo.Parent.FullName + objDirInfo.Name
             ProgressBar1.Value = 35
             ' With no ".{" in the path the folder gets the suffix appended. Otherwise it is locked
             ' already and stays as it is.
@@ -51,7 +50,6 @@ Public Class frmMain
         status = arr(1)
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             Dim objDirInfo As New DirectoryInfo(FolderBrowserDialog1.SelectedPath)
-            Dim files As String = objDirInfo.Parent.FullName + objDirInfo.Name
             ProgressBar1.Value = 35
             ' With no ".{" in the path the folder is not locked and stays as it is.
             If FolderBrowserDialog1.SelectedPath.LastIndexOf(".{") = -1 Then
