@@ -3,23 +3,23 @@ Namespace Folder_Locker
 Public Class frmMain
     Public status As String
     ''' <summary>
-    ''' arr(5) holds six suffixes, indexes 0 to 5; getstatus loops over exactly that range, so
+    ''' The six suffixes sit at indexes 0 to 5; getstatus loops over exactly that range, so
     ''' adding a suffix means widening both.
     ''' </summary>
-    Dim arr(5) As String
+    Dim suffixes(5) As String
     Private Sub FrmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         status = ""
         ' Every suffix starts with ".{", which the click handlers use to tell an already renamed
         ' folder from a plain one.
-        arr(0) = ".{2559a1f2-21d7-11d4-bdaf-00c04f60b9f0}"
-        arr(1) = ".{21ec2020-3aea-1069-a2dd-08002b30309d}"
-        arr(2) = ".{2559a1f4-21d7-11d4-ddaf-00c04f60b9f0}"
-        arr(3) = ".{645ff040-5081-101b-9f0b-00aa002f954e}"
-        arr(4) = ".{2559a1f1-21d7-11d4-bdaf-00c04f60b9f0}"
-        arr(5) = ".{7007acc7-3202-11d1-aad2-00805fc1270e}"
+        suffixes(0) = ".{2559a1f2-21d7-11d4-bdaf-00c04f60b9f0}"
+        suffixes(1) = ".{21ec2020-3aea-1069-a2dd-08002b30309d}"
+        suffixes(2) = ".{2559a1f4-21d7-11d4-ddaf-00c04f60b9f0}"
+        suffixes(3) = ".{645ff040-5081-101b-9f0b-00aa002f954e}"
+        suffixes(4) = ".{2559a1f1-21d7-11d4-bdaf-00c04f60b9f0}"
+        suffixes(5) = ".{7007acc7-3202-11d1-aad2-00805fc1270e}"
     End Sub
     Private Sub BtnLock_Click(sender As Object, e As EventArgs) Handles btnLock.Click
-        status = arr(0)
+        status = suffixes(0)
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             Dim objDirInfo As New DirectoryInfo(FolderBrowserDialog1.SelectedPath)
             ProgressBar1.Value = 35
@@ -47,7 +47,7 @@ Public Class frmMain
         End If
     End Sub
     Private Sub BtnUnlock_Click(sender As Object, e As EventArgs) Handles btnUnlock.Click
-        status = arr(1)
+        status = suffixes(1)
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             Dim objDirInfo As New DirectoryInfo(FolderBrowserDialog1.SelectedPath)
             ProgressBar1.Value = 35
@@ -72,7 +72,7 @@ Public Class frmMain
     ''' </summary>
     Private Function getstatus(stat As String) As String
         For i As Integer = 0 To 5
-            If stat.LastIndexOf(arr(i)) <> -1 Then
+            If stat.LastIndexOf(suffixes(i)) <> -1 Then
                 stat = stat.Substring(stat.LastIndexOf("."))
             End If
         Next
